@@ -5,12 +5,12 @@ Imports System.Text
 Public Class Form1
     Public dir_csv As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments + "\RPPCAL\医薬品マスター.csv"
     ''' <summary>
-    ''' Folder paths end in a backslash because file names are appended directly.
+    ''' Folder paths end in the platform's separator because file names are appended directly.
     ''' </summary>
-    Dim dir_gazo As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments + "\RPPCAL\YAKIMG_NOW\"
-    Dim dir_mdb As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments + "\RPPCAL\recept.mdb"
-    Dim dir_img_old As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments + "\RPPCAL\YAKIMG_OLD\"
-    Dim dir_img_new As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments + "\RPPCAL\YAKIMG_NEW\"
+    Dim dir_gazo As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "RPPCAL", "YAKIMG_NOW") + Path.DirectorySeparatorChar
+    Dim dir_mdb As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "RPPCAL", "recept.mdb")
+    Dim dir_img_old As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "RPPCAL", "YAKIMG_OLD") + Path.DirectorySeparatorChar
+    Dim dir_img_new As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "RPPCAL", "YAKIMG_NEW") + Path.DirectorySeparatorChar
     ''' <summary>
     ''' Codes of the source drug (kikin_code1) and the target drug (kikin_code2). A drug's photo is
     ''' dir_gazo + code + ".jpg".
@@ -312,9 +312,9 @@ Public Class Form1
 
                             Dim dir_f As String = ""
                             ' There is one folder per day, named yyyy年MM月dd日 with a trailing
-                            ' backslash so the file name can be appended. Dir returns "" when the
+                            ' separator so the file name can be appended. Dir returns "" when the
                             ' folder does not exist.
-                            dir_f = dir_img_new + Format(Now, "yyyy年MM月dd日") + "\"
+                            dir_f = dir_img_new + Format(Now, "yyyy年MM月dd日") + Path.DirectorySeparatorChar
                             If Dir(dir_f, FileAttribute.Directory) = "" Then
                                 System.IO.Directory.CreateDirectory(dir_f)
                             Else
@@ -345,7 +345,7 @@ aa:
                             bmp.Dispose()
 
                             Dim dir_f As String = ""
-                            dir_f = dir_img_new + Format(Now, "yyyy年MM月dd日") + "\"
+                            dir_f = dir_img_new + Format(Now, "yyyy年MM月dd日") + Path.DirectorySeparatorChar
                             If Dir(dir_f, FileAttribute.Directory) = "" Then
                                 System.IO.Directory.CreateDirectory(dir_f)
                             Else
@@ -394,7 +394,7 @@ aa:
                         bmp.Dispose()
 
                         Dim dir_f As String = ""
-                        dir_f = dir_img_new + Format(Now, "yyyy年MM月dd日") + "\"
+                        dir_f = dir_img_new + Format(Now, "yyyy年MM月dd日") + Path.DirectorySeparatorChar
                         If Dir(dir_f, FileAttribute.Directory) = "" Then
                             System.IO.Directory.CreateDirectory(dir_f)
                         Else
@@ -419,7 +419,7 @@ aa:
                         bmp.Dispose()
 
                         Dim dir_f As String = ""
-                        dir_f = dir_img_new + Format(Now, "yyyy年MM月dd日") + "\"
+                        dir_f = dir_img_new + Format(Now, "yyyy年MM月dd日") + Path.DirectorySeparatorChar
                         If Dir(dir_f, FileAttribute.Directory) = "" Then
                             System.IO.Directory.CreateDirectory(dir_f)
                         Else
@@ -446,7 +446,7 @@ aa:
         ErrorProvider1.SetError(PictureBox1, "")
         ' Guards the case of no selection, such as right after a search when the first row has
         ' been deselected.
-        If DataGridView1.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView1.SelectedCells.Count > 0 Then
             Label5.Visible = False
             PictureBox1.Image = Nothing
             kikin_code1 = DataGridView1.SelectedCells(0).Value
@@ -478,7 +478,7 @@ aa:
     Private Sub DataGridView1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView1.DoubleClick
         ErrorProvider1.SetError(TextBox1, "")
         ErrorProvider1.SetError(PictureBox1, "")
-        If DataGridView1.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView1.SelectedCells.Count > 0 Then
             Label5.Visible = False
             PictureBox1.Image = Nothing
             kikin_code1 = DataGridView1.SelectedCells(0).Value
@@ -503,7 +503,7 @@ aa:
 
     Private Sub DataGridView2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView2.Click
         ErrorProvider1.SetError(TextBox2, "")
-        If DataGridView2.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView2.SelectedCells.Count > 0 Then
             Label6.Visible = False
             PictureBox2.Image = Nothing
             Label2.Visible = True
@@ -528,7 +528,7 @@ aa:
 
     Private Sub DataGridView2_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView2.DoubleClick
         ErrorProvider1.SetError(TextBox2, "")
-        If DataGridView2.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView2.SelectedCells.Count > 0 Then
             Label6.Visible = False
             PictureBox2.Image = Nothing
             Label2.Visible = True
@@ -868,7 +868,7 @@ loop_0:
         ' A click picks the row directly, so an earlier search hit no longer decides what Button5
         ' copies.
         kensaku_gaitou = -1
-        If DataGridView3.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView3.SelectedCells.Count > 0 Then
             Label5.Visible = False
             Dim fn As String = ""
             PictureBox1.Image = Nothing
@@ -893,7 +893,7 @@ loop_0:
     Private Sub DataGridView3_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView3.DoubleClick
         err_clear()
         kensaku_gaitou = -1
-        If DataGridView3.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView3.SelectedCells.Count > 0 Then
             Label5.Visible = False
             Dim fn As String = ""
             PictureBox1.Image = Nothing
@@ -918,7 +918,7 @@ loop_0:
     Private Sub DataGridView1_CurrentCellChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView1.CurrentCellChanged
         ErrorProvider1.SetError(TextBox1, "")
         ErrorProvider1.SetError(PictureBox1, "")
-        If DataGridView1.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView1.SelectedCells.Count > 0 Then
             Label5.Visible = False
             PictureBox1.Image = Nothing
             kikin_code1 = DataGridView1.SelectedCells(0).Value
@@ -943,7 +943,7 @@ loop_0:
 
     Private Sub DataGridView2_CurrentCellChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView2.CurrentCellChanged
         ErrorProvider1.SetError(TextBox2, "")
-        If DataGridView2.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView2.SelectedCells.Count > 0 Then
             Label6.Visible = False
             PictureBox2.Image = Nothing
             Label2.Visible = True
@@ -968,7 +968,7 @@ loop_0:
     Private Sub DataGridView3_CurrentCellChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView3.CurrentCellChanged
         ErrorProvider1.SetError(TextBox1, "")
         ErrorProvider1.SetError(PictureBox1, "")
-        If DataGridView3.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView3.SelectedCells.Count > 0 Then
             Label5.Visible = False
             Dim fn As String = ""
             PictureBox1.Image = Nothing

@@ -8,12 +8,12 @@ Public Class Form2
     ''' <summary>
     ''' Current photos are named knpplus plus ".jpg" in this folder.
     ''' </summary>
-    Dim dir_gazo As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\RPPCAL\YAKIMG_NOW\"             '画像があるディレクトリ173
-    Dim dir_mdb As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\RPPCAL\recept.mdb"       'accessファイルが入ったディレクトリ
+    Dim dir_gazo As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "RPPCAL", "YAKIMG_NOW") + Path.DirectorySeparatorChar             '画像があるディレクトリ173
+    Dim dir_mdb As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "RPPCAL", "recept.mdb")       'accessファイルが入ったディレクトリ
     ''' <summary>
     ''' Archived copies live here; archive mode lists and deletes them.
     ''' </summary>
-    Dim dir_img_old As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\RPPCAL\YAKIMG_OLD\"             '画像があるディレクトリ173
+    Dim dir_img_old As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "RPPCAL", "YAKIMG_OLD") + Path.DirectorySeparatorChar             '画像があるディレクトリ173
 
     Dim kikin_code1 As String = ""
     ''' <summary>
@@ -254,7 +254,7 @@ Public Class Form2
     Private Sub DataGridView1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView1.Click
         Call err_clear()
 
-        If DataGridView1.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView1.SelectedCells.Count > 0 Then
             Label5.Visible = False
             PictureBox1.Image = Nothing
             Label1.Visible = True
@@ -286,7 +286,7 @@ Public Class Form2
     Private Sub DataGridView1_CurrentCellChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView1.CurrentCellChanged
         Call err_clear()
 
-        If DataGridView1.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView1.SelectedCells.Count > 0 Then
             Label5.Visible = False
             PictureBox1.Image = Nothing
             Label1.Visible = True
@@ -316,7 +316,7 @@ Public Class Form2
     End Sub
     Private Sub DataGridView1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView1.DoubleClick
         Call err_clear()
-        If DataGridView1.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView1.SelectedCells.Count > 0 Then
             Label5.Visible = False
             PictureBox1.Image = Nothing
             Label1.Visible = True
@@ -641,7 +641,7 @@ Public Class Form2
         Call err_clear()
         kensaku_gaitou = -1
 
-        If DataGridView2.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView2.SelectedCells.Count > 0 Then
             Label5.Visible = False
             PictureBox1.Image = Nothing
 
@@ -670,7 +670,7 @@ Public Class Form2
         ' until a row is picked here.
         kensaku_gaitou = -1
 
-        If DataGridView2.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView2.SelectedCells.Count > 0 Then
 
             Label5.Visible = False
             PictureBox1.Image = Nothing
@@ -698,7 +698,7 @@ Public Class Form2
         Call err_clear()
         kensaku_gaitou = -1
 
-        If DataGridView2.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If DataGridView2.SelectedCells.Count > 0 Then
             Label5.Visible = False
             PictureBox1.Image = Nothing
             Label1.Visible = True
