@@ -286,10 +286,16 @@ Public Class Form1
                         Dim dr As Integer
                         dr = MsgBox("上書き保存してもよいですか", MsgBoxStyle.OkCancel, "上書き保存")
                         If dr = vbOK Then
+                            ' The backup is named code(yyyyMMdd-HHmm).jpg, so two saves of one
+                            ' code within the same minute share a name and the later one replaces
+                            ' the earlier. The current photo is archived before it is overwritten.
+                            Dim bmp5 As New System.Drawing.Bitmap(dir_gazo + kikin_code2 + ".jpg")
+                            bmp5.Save(dir_img_old + kikin_code2 + "(" + Format(Now, "yyyyMMdd-HHmm") + ")" + ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+                            bmp5.Dispose()
+
                             ' If the target cannot be written, for example because another program
                             ' holds it, the message asks to close that program and retry. The jump
-                            ' to aa then skips the backup, the daily copy and the completion
-                            ' message.
+                            ' to aa then skips the daily copy and the completion message.
                             Try
                                 ' A Bitmap built from a path keeps that file locked until Dispose,
                                 ' so each one is disposed right after Save. Saving as
@@ -302,13 +308,6 @@ Public Class Form1
                                 MsgBox("RPPMANを終了してから" & Chr(13) & Chr(10) & "再度、画像複写を行って下さい")
                                 GoTo aa
                             End Try
-
-                            ' The backup is named code(yyyyMMdd-HHmm).jpg, so two saves of one
-                            ' code within the same minute share a name and the later one replaces
-                            ' the earlier.
-                            Dim bmp5 As New System.Drawing.Bitmap(dir_gazo + kikin_code2 + ".jpg")
-                            bmp5.Save(dir_img_old + kikin_code2 + "(" + Format(Now, "yyyyMMdd-HHmm") + ")" + ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
-                            bmp5.Dispose()
 
                             Dim dir_f As String = ""
                             ' There is one folder per day, named yyyy年MM月dd日 with a trailing
@@ -968,12 +967,13 @@ loop_0:
     Private Sub DataGridView3_CurrentCellChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataGridView3.CurrentCellChanged
         ErrorProvider1.SetError(TextBox1, "")
         ErrorProvider1.SetError(PictureBox1, "")
+        ' As with Click, a row picked here no longer copies the last search hit.
+        kensaku_gaitou = -1
         If DataGridView3.SelectedCells.Count > 0 Then
             Label5.Visible = False
             Dim fn As String = ""
             PictureBox1.Image = Nothing
-            ' Here kikin_code1 holds an archive file name, not a drug code. Unlike Click, this
-            ' handler leaves kensaku_gaitou as it is.
+            ' Here kikin_code1 holds an archive file name, not a drug code.
             kikin_code1 = DataGridView3.SelectedCells(1).Value
             fn = dir_img_old + kikin_code1
 
