@@ -1,0 +1,115 @@
+''' <summary>Form2: deleting a drug's photo (jobs D1 to D4).</summary>
+Public Class DeleteTests
+    Inherits FormTest
+
+    Private Function Search(ByVal text As String) As WindowsApplication1.Form2
+        Dim f2 As WindowsApplication1.Form2 = MyProject.Forms.Form2
+        f2.TextBox1.Text = text
+        f2.Button1.PerformClick()
+        Return f2
+    End Function
+
+    <Fact>
+    Public Sub D1_PickedDrugShowsItsPhotoOrNoImage()
+        Photo(Path.Combine(NowDir, "4444444440.jpg"), Color.Red)
+        Dim f2 As WindowsApplication1.Form2 = OpenDelete()
+        ClickRow(Search("ロキソ").DataGridView1, 0)
+        Assert.Equal({"4444444440"}, Column(f2.DataGridView1, 0))
+        Assert.True(IsColour(f2.PictureBox1.Image, Color.Red))
+        Assert.Equal("取込薬品画像：ﾛｷｿﾆﾝ60MG", f2.Label1.Text)
+
+        ClickRow(Search("ｱﾑﾛ").DataGridView1, 0)
+        Assert.Null(f2.PictureBox1.Image)
+        Assert.Equal("NO IMAGE", f2.Label5.Text)
+    End Sub
+
+    <Fact>
+    Public Sub D1_DoubleClickShowsTheNameCutTo24BytesWithoutMiddleDots()
+        Photo(Path.Combine(NowDir, "6666666660.jpg"), Color.Red)
+        Dim f2 As WindowsApplication1.Form2 = OpenDelete()
+        MoveTo(Search("ｱｾﾄ").DataGridView1, 0)
+        Raise(f2.DataGridView1, "OnDoubleClick")
+        Assert.Equal("ｱｾﾄｱﾐﾉﾌｪﾝｺﾃﾞｲﾝ錠剤ｶﾌﾟｾﾙ", f2.Label1.Text)
+    End Sub
+
+    <Fact>
+    Public Sub D2_DeleteArchivesThePhotoUnlessCompleteDeletion()
+        Photo(Path.Combine(NowDir, "4444444440.jpg"), Color.Red)
+        Photo(Path.Combine(NowDir, "1111111110.jpg"), Color.Blue)
+        Dim f2 As WindowsApplication1.Form2 = OpenDelete()
+        ClickRow(Search("ﾛｷｿ").DataGridView1, 0)
+        f2.Button5.PerformClick()
+        Assert.Equal({"画像削除"}, Captions)
+        Assert.False(File.Exists(Path.Combine(NowDir, "4444444440.jpg")))
+        Assert.True(IsColour(Archived("4444444440").Single(), Color.Red))
+        Assert.Equal("NO IMAGE", f2.Label5.Text)
+
+        f2.CheckBox2.Checked = True
+        ClickRow(Search("ｱﾑﾛ").DataGridView1, 0)
+        f2.Button5.PerformClick()
+        Assert.False(File.Exists(Path.Combine(NowDir, "1111111110.jpg")))
+        Assert.Empty(Archived("1111111110"))
+    End Sub
+
+    <Fact>
+    Public Sub D2_DeleteNeedsAPhotoAndAsksFirst()
+        Photo(Path.Combine(NowDir, "4444444440.jpg"), Color.Red)
+        Dim f2 As WindowsApplication1.Form2 = OpenDelete()
+        f2.Button5.PerformClick()
+        Assert.Equal("画像を選択してください", f2.ErrorProvider1.GetError(f2.PictureBox1))
+        ClickRow(Search("ｱﾑﾛ").DataGridView1, 0)
+        f2.Button5.PerformClick()
+        Assert.Empty(Captions)
+
+        ClickRow(Search("ﾛｷｿ").DataGridView1, 0)
+        Assert.Equal("", f2.ErrorProvider1.GetError(f2.PictureBox1))
+        Answers.Enqueue(DialogResult.Cancel)
+        f2.Button5.PerformClick()
+        Assert.True(File.Exists(Path.Combine(NowDir, "4444444440.jpg")))
+        Assert.Empty(Archived("4444444440"))
+    End Sub
+
+    <Fact>
+    Public Sub D3_ArchiveModeDeletesTheFoundOrPickedFile()
+        Photo(Path.Combine(OldDir, "1111111110(20250101-0900).jpg"), Color.Red)
+        Photo(Path.Combine(OldDir, "9999999990(20250103-0900).jpg"), Color.Lime)
+        Dim f2 As WindowsApplication1.Form2 = OpenDelete()
+        f2.CheckBox3.Checked = True
+        Dim grid As DataGridView = f2.DataGridView2
+        Assert.Equal("NO NAME", grid(2, RowOf(grid, 0, "9999999990")).Value)
+        Assert.Equal("アムロジンＯＤ５ｍｇ", grid(2, RowOf(grid, 0, "1111111110")).Value)
+
+        f2.TextBox1.Text = "ｱﾑﾛ"
+        f2.Button1.PerformClick()
+        Assert.Equal("検索行：" & RowOf(grid, 0, "1111111110") + 1 & "行目", f2.Label1.Text)
+        Assert.True(IsColour(f2.PictureBox1.Image, Color.Red))
+        f2.Button5.PerformClick()
+        Assert.Equal({"9999999990(20250103-0900).jpg"}, Directory.GetFiles(OldDir).Select(AddressOf Path.GetFileName))
+        Assert.Equal({"9999999990"}, Column(grid, 0))
+
+        ClickRow(grid, 0)
+        Assert.True(IsColour(f2.PictureBox1.Image, Color.Lime))
+        f2.Button5.PerformClick()
+        Assert.Empty(Directory.GetFiles(OldDir))
+        Assert.Equal(0, grid.RowCount)
+    End Sub
+
+    <Fact>
+    Public Sub D4_ClearResetsAndBackClosesToTheMenu()
+        Photo(Path.Combine(NowDir, "4444444440.jpg"), Color.Red)
+        Dim f2 As WindowsApplication1.Form2 = OpenDelete()
+        ClickRow(Search("ﾛｷｿ").DataGridView1, 0)
+        f2.CheckBox3.Checked = True
+        f2.Button3.PerformClick()
+        Assert.False(f2.CheckBox3.Checked)
+        Assert.False(f2.DataGridView2.Visible)
+        Assert.Equal(0, f2.DataGridView1.ColumnCount)
+        Assert.Null(f2.PictureBox1.Image)
+        Assert.Equal("", f2.TextBox1.Text)
+
+        Assert.False(Menu.Enabled)
+        f2.Button6.PerformClick()
+        Assert.True(f2.IsDisposed)
+        Assert.True(Menu.Enabled)
+    End Sub
+End Class
