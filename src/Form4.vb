@@ -14,7 +14,7 @@ Public Class Form4
     Dim dir_img_old As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "RPPCAL", "YAKIMG_OLD") + Path.DirectorySeparatorChar
     Dim dir_img_new As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "RPPCAL", "YAKIMG_NEW") + Path.DirectorySeparatorChar
     ''' <summary>
-    ''' The folder Form5 checked; its images are named code.jpg or code.jpeg.
+    ''' The folder Form5 checked; its images are named code.jpg or code.jpeg, in any case.
     ''' </summary>
     Public FolderName As String = ""
     ''' <summary>
@@ -39,10 +39,9 @@ Public Class Form4
             For Each grid As DataGridView In New DataGridView() {DataGridView1, DataGridView2}
                 For Each row As DataGridViewRow In grid.Rows
                     Dim code As String = row.Cells(1).Value
-                    Dim file_fp As String = Path.Combine(FolderName, code + ".jpg")
-                    If Not System.IO.File.Exists(file_fp) Then
-                        file_fp = Path.Combine(FolderName, code + ".jpeg")
-                    End If
+                    ' The image as Form5 listed it, by its name in the folder: code.jpg, else
+                    ' code.jpeg, the extension in any case.
+                    Dim file_fp As String = Directory.GetFiles(FolderName, code + ".*").Where(Function(f) Path.GetExtension(f).ToLower() = ".jpg" Or Path.GetExtension(f).ToLower() = ".jpeg").OrderBy(Function(f) f.Length).First()
                     ' As in Form1's Button5, the photo being replaced is archived first as
                     ' code(yyyyMMdd-HHmm).jpg.
                     If System.IO.File.Exists(dir_gazo + code + ".jpg") Then

@@ -4,14 +4,15 @@ Public Class ImportTests
 
     ''' <summary>
     ''' Opens the import from the menu and checks a folder holding a replacement (a code that has
-    ''' a photo), a new .jpeg with a CSV name, a new one without, and a file that doesn't qualify.
+    ''' a photo), a new .jpeg with a CSV name, a new upper-case .JPG without, and a file that
+    ''' doesn't qualify.
     ''' </summary>
     Private Function CheckFolder() As WindowsApplication1.Form4
         Photo(Path.Combine(NowDir, "1111111110.jpg"), Color.Red)
         Dim folder As String = Directory.CreateDirectory(Path.Combine(Root, "camera")).FullName
         Photo(Path.Combine(folder, "1111111110.jpg"), Color.Blue)
         Photo(Path.Combine(folder, "4444444440.jpeg"), Color.Lime)
-        Photo(Path.Combine(folder, "9999999990.jpg"), Color.Yellow)
+        Photo(Path.Combine(folder, "9999999990.JPG"), Color.Yellow)
         Photo(Path.Combine(folder, "photo.jpg"), Color.Yellow)
         Menu.Show()
         Menu.Button3.PerformClick()
