@@ -116,6 +116,7 @@ Public Class Form1
                         ' The text is matched against hidden column 3, the CSV field-6 name. VB
                         ' Like treats ?, # and [ in the typed text as pattern characters.
                         If DataGridView3(3, kensaku_gyou).Value Like "*" + TextBox1.Text + "*" Then
+                            DataGridView3.ClearSelection()
                             DataGridView3.Rows(kensaku_gyou).Selected = True
                             DataGridView3.FirstDisplayedScrollingRowIndex = kensaku_gyou
                             Label3.Visible = True
@@ -156,6 +157,9 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' AllowDrop is set in code; without it the drag handlers never run.
         PictureBox1.AllowDrop = True
+        ' The binding context is made before any grid is bound: under Mono, making it when
+        ' DataGridView2 is first bound moves DataGridView3 back to row 0, off the picked photo.
+        Me.BindingContext = New BindingContext()
         TextBox1.Focus()
     End Sub
 
@@ -973,19 +977,20 @@ loop_0:
             Label5.Visible = False
             Dim fn As String = ""
             PictureBox1.Image = Nothing
-            ' Here kikin_code1 holds an archive file name, not a drug code.
-            kikin_code1 = DataGridView3.SelectedCells(1).Value
+            ' Here kikin_code1 holds an archive file name, not a drug code. It is read from the
+            ' current row, as the selection may not have moved there yet.
+            kikin_code1 = DataGridView3.CurrentRow.Cells(1).Value
             fn = dir_img_old + kikin_code1
 
             Try
                 Dim fs As New FileStream(fn, FileMode.Open, FileAccess.Read)
                 PictureBox1.Image = Image.FromStream(fs)
                 fs.Close()
-                Label1.Text = DataGridView3.SelectedCells(2).Value
+                Label1.Text = DataGridView3.CurrentRow.Cells(2).Value
                 Label5.Text = ""
             Catch ex As Exception
                 Label5.Visible = True
-                Label1.Text = DataGridView3.SelectedCells(2).Value
+                Label1.Text = DataGridView3.CurrentRow.Cells(2).Value
                 Label5.Text = "NO IMAGE"
             End Try
             Label3.Visible = True

@@ -124,6 +124,7 @@ Public Class Form2
                     ' Matching uses VB Like on the hidden half-width name, so ?, # and [ typed in
                     ' the box act as pattern characters, not literals.
                     If DataGridView2.Item(3, kensaku_gyou).Value Like "*" + TextBox1.Text + "*" Then
+                        DataGridView2.ClearSelection()
                         DataGridView2.Rows(kensaku_gyou).Selected = True
                         DataGridView2.FirstDisplayedScrollingRowIndex = kensaku_gyou
                         Label1.Visible = True
@@ -677,17 +678,18 @@ Public Class Form2
             Label1.Visible = True
 
             Dim pic_dir As String = ""
-            pic_dir = dir_img_old & DataGridView2.SelectedCells(1).Value
+            ' Read from the current row, as the selection may not have moved there yet.
+            pic_dir = dir_img_old & DataGridView2.CurrentRow.Cells(1).Value
             Try
                 Dim fs_ As New System.IO.FileStream(pic_dir, IO.FileMode.Open, IO.FileAccess.Read)
                 PictureBox1.Image = System.Drawing.Image.FromStream(fs_)
                 fs_.Close()
 
-                Label1.Text = "取込薬品画像：" & DataGridView2.SelectedCells(2).Value
+                Label1.Text = "取込薬品画像：" & DataGridView2.CurrentRow.Cells(2).Value
                 Label5.Text = ""
             Catch ex As Exception
                 Label5.Visible = True
-                Label1.Text = "取込薬品画像：" & DataGridView2.SelectedCells(2).Value
+                Label1.Text = "取込薬品画像：" & DataGridView2.CurrentRow.Cells(2).Value
                 Label5.Text = "NO IMAGE"
             End Try
 

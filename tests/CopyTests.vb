@@ -149,37 +149,35 @@ Public Class CopyTests
         Assert.True(IsColour(Path.Combine(NowDir, "4444444440.jpg"), Color.Yellow))
     End Sub
 
-    ''' <summary>Archived photos: a nine-character key with a name, and one with no CSV line.</summary>
-    Private Sub MakeArchive()
-        Photo(Path.Combine(OldDir, "1111111110(20250101-0900).jpg"), Color.Red)
-        Photo(Path.Combine(OldDir, "1111111119(20250102-0900).jpg"), Color.Blue)
-        Photo(Path.Combine(OldDir, "9999999990(20250103-0900).jpg"), Color.Lime)
-    End Sub
-
     <Fact>
-    Public Sub C8_ArchiveModeListsNamesAndCopiesThePickedPhoto()
+    Public Sub C8_ArchiveModeListsNamesAndCopiesThePickedPhotoOrTheLastHit()
         MakeArchive()
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
-        PickTarget("ﾛｷｿ", "4444444440")
         f1.CheckBox2.Checked = True
         Dim grid As DataGridView = f1.DataGridView3
         Assert.Equal(3, grid.RowCount)
         Assert.Equal("アムロジンＯＤ５ｍｇ", grid(2, RowOf(grid, 0, "1111111119")).Value)
         Assert.Equal("NO NAME", grid(2, RowOf(grid, 0, "9999999990")).Value)
 
-        ClickRow(grid, RowOf(grid, 0, "9999999990"))
-        Assert.True(IsColour(f1.PictureBox1.Image, Color.Lime))
-        Assert.Equal("取込薬品画像：NO NAME", f1.Label3.Text)
+        ' Picked, then the target searched and picked, as a user does.
+        Dim picked As Color = ColourOf(grid, 2)
+        ClickRow(grid, 2)
+        Assert.True(IsColour(f1.PictureBox1.Image, picked))
+        Assert.Equal("取込薬品画像：" & grid(2, 2).Value, f1.Label3.Text)
+        PickTarget("ﾛｷｿ", "4444444440")
+        Assert.True(IsColour(f1.PictureBox1.Image, picked))
         f1.Button5.PerformClick()
-        Assert.True(IsColour(Path.Combine(NowDir, "4444444440.jpg"), Color.Lime))
+        Assert.True(IsColour(Path.Combine(NowDir, "4444444440.jpg"), picked))
 
-        ' A find-next hit is what Button5 copies.
+        ' Of two find-next hits, the second is shown and copied.
+        Dim second As Integer = Math.Max(RowOf(grid, 0, "1111111110"), RowOf(grid, 0, "1111111119"))
         f1.TextBox1.Text = "OD5"
         f1.Button1.PerformClick()
-        Dim hit As Integer = f1.kensaku_gaitou
-        Assert.Equal("検索行：" & hit + 1 & "行目", f1.Label3.Text)
+        f1.Button1.PerformClick()
+        Assert.Equal("検索行：" & second + 1 & "行目", f1.Label3.Text)
+        Assert.True(IsColour(f1.PictureBox1.Image, ColourOf(grid, second)))
         f1.Button5.PerformClick()
-        Assert.Equal(IsColour(Path.Combine(OldDir, CStr(grid(1, hit).Value)), Color.Red), IsColour(Path.Combine(NowDir, "4444444440.jpg"), Color.Red))
+        Assert.True(IsColour(Path.Combine(NowDir, "4444444440.jpg"), ColourOf(grid, second)))
     End Sub
 
     <Fact>
@@ -205,20 +203,19 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C8_RowMovedToAfterAHitIsTheOneCopied()
+    Public Sub C8_DownKeyAfterAHitShowsAndCopiesTheNextRow()
         MakeArchive()
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
         PickTarget("ﾛｷｿ", "4444444440")
         f1.CheckBox2.Checked = True
         Dim grid As DataGridView = f1.DataGridView3
-        f1.TextBox1.Text = "NO"
+        f1.TextBox1.Text = CStr(grid(3, 0).Value)
         f1.Button1.PerformClick()
-        Dim moved As Integer = RowOf(grid, 0, "1111111119")
-        If grid.CurrentCell.RowIndex = moved Then MoveTo(grid, RowOf(grid, 0, "1111111110"))
-        MoveTo(grid, moved)
-        Assert.True(IsColour(f1.PictureBox1.Image, Color.Blue))
+        Assert.Equal(0, f1.kensaku_gaitou)
+        PressDown(grid)
+        Assert.True(IsColour(f1.PictureBox1.Image, ColourOf(grid, 1)))
         f1.Button5.PerformClick()
-        Assert.True(IsColour(Path.Combine(NowDir, "4444444440.jpg"), Color.Blue))
+        Assert.True(IsColour(Path.Combine(NowDir, "4444444440.jpg"), ColourOf(grid, 1)))
     End Sub
 
     <Fact>

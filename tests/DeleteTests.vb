@@ -27,7 +27,7 @@ Public Class DeleteTests
     Public Sub D1_DoubleClickShowsTheNameCutTo24BytesWithoutMiddleDots()
         Photo(Path.Combine(NowDir, "6666666660.jpg"), Color.Red)
         Dim f2 As WindowsApplication1.Form2 = OpenDelete()
-        MoveTo(Search("ｱｾﾄ").DataGridView1, 0)
+        ClickRow(Search("ｱｾﾄ").DataGridView1, 0)
         Raise(f2.DataGridView1, "OnDoubleClick")
         Assert.Equal("ｱｾﾄｱﾐﾉﾌｪﾝｺﾃﾞｲﾝ錠剤ｶﾌﾟｾﾙ", f2.Label1.Text)
     End Sub
@@ -71,27 +71,36 @@ Public Class DeleteTests
 
     <Fact>
     Public Sub D3_ArchiveModeDeletesTheFoundOrPickedFile()
-        Photo(Path.Combine(OldDir, "1111111110(20250101-0900).jpg"), Color.Red)
-        Photo(Path.Combine(OldDir, "9999999990(20250103-0900).jpg"), Color.Lime)
+        MakeArchive()
         Dim f2 As WindowsApplication1.Form2 = OpenDelete()
         f2.CheckBox3.Checked = True
         Dim grid As DataGridView = f2.DataGridView2
         Assert.Equal("NO NAME", grid(2, RowOf(grid, 0, "9999999990")).Value)
-        Assert.Equal("アムロジンＯＤ５ｍｇ", grid(2, RowOf(grid, 0, "1111111110")).Value)
+        Assert.Equal("アムロジンＯＤ５ｍｇ", grid(2, RowOf(grid, 0, "1111111119")).Value)
 
+        ' Of two find-next hits, the second is shown and deleted, and the first stays.
+        Dim first As String = CStr(grid(1, Math.Min(RowOf(grid, 0, "1111111110"), RowOf(grid, 0, "1111111119"))).Value)
+        Dim second As Integer = Math.Max(RowOf(grid, 0, "1111111110"), RowOf(grid, 0, "1111111119"))
+        Dim found As String = CStr(grid(1, second).Value)
+        Dim colour As Color = ColourOf(grid, second)
         f2.TextBox1.Text = "ｱﾑﾛ"
         f2.Button1.PerformClick()
-        Assert.Equal("検索行：" & RowOf(grid, 0, "1111111110") + 1 & "行目", f2.Label1.Text)
-        Assert.True(IsColour(f2.PictureBox1.Image, Color.Red))
+        f2.Button1.PerformClick()
+        Assert.Equal("検索行：" & second + 1 & "行目", f2.Label1.Text)
+        Assert.True(IsColour(f2.PictureBox1.Image, colour))
         f2.Button5.PerformClick()
-        Assert.Equal({"9999999990(20250103-0900).jpg"}, Directory.GetFiles(OldDir).Select(AddressOf Path.GetFileName))
-        Assert.Equal({"9999999990"}, Column(grid, 0))
+        Assert.False(File.Exists(Path.Combine(OldDir, found)))
+        Assert.True(File.Exists(Path.Combine(OldDir, first)))
+        Assert.Equal(Directory.GetFiles(OldDir).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n), Column(grid, 1).OrderBy(Function(n) n))
 
+        ' A row picked, then Down: the next row is shown and deleted.
         ClickRow(grid, 0)
-        Assert.True(IsColour(f2.PictureBox1.Image, Color.Lime))
+        PressDown(grid)
+        Dim kept As String = CStr(grid(1, 0).Value)
+        Assert.True(IsColour(f2.PictureBox1.Image, ColourOf(grid, 1)))
         f2.Button5.PerformClick()
-        Assert.Empty(Directory.GetFiles(OldDir))
-        Assert.Equal(0, grid.RowCount)
+        Assert.Equal({kept}, Directory.GetFiles(OldDir).Select(AddressOf Path.GetFileName))
+        Assert.Equal({kept}, Column(grid, 1))
     End Sub
 
     <Fact>

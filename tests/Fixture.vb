@@ -128,17 +128,25 @@ Public MustInherit Class FormTest
         method.Invoke(control, {If(e, EventArgs.Empty)})
     End Sub
 
-    ''' <summary>Moves to a row as the arrow keys do: the row is selected and made current.</summary>
-    Protected Shared Sub MoveTo(ByVal grid As DataGridView, ByVal row As Integer)
-        grid.ClearSelection()
-        grid.Rows(row).Selected = True
-        grid.CurrentCell = grid(0, row)
+    ''' <summary>
+    ''' Picks a row as the user does: a left-button press and release on its first cell, through
+    ''' the grid's own message handling (which raises the grid's Click).
+    ''' </summary>
+    Protected Shared Sub ClickRow(ByVal grid As DataGridView, ByVal row As Integer)
+        Dim cell As Rectangle = grid.GetCellDisplayRectangle(0, row, False)
+        Dim at As New IntPtr((cell.Y + 2) << 16 Or (cell.X + 2))
+        Send(grid, Message.Create(grid.Handle, &H201, New IntPtr(1), at))
+        Send(grid, Message.Create(grid.Handle, &H202, IntPtr.Zero, at))
     End Sub
 
-    ''' <summary>Picks a row as a click does: it moves there, then the grid's Click runs.</summary>
-    Protected Shared Sub ClickRow(ByVal grid As DataGridView, ByVal row As Integer)
-        MoveTo(grid, row)
-        Raise(grid, "OnClick")
+    ''' <summary>Presses the Down key in the grid, handed on as the message loop does.</summary>
+    Protected Shared Sub PressDown(ByVal grid As DataGridView)
+        Dim key As Message = Message.Create(grid.Handle, &H100, New IntPtr(Keys.Down), IntPtr.Zero)
+        If Not grid.PreProcessMessage(key) Then Send(grid, key)
+    End Sub
+
+    Private Shared Sub Send(ByVal control As Control, ByVal m As Message)
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {m})
     End Sub
 
     ''' <summary>The index of the first row whose cell in the column holds the value.</summary>
@@ -156,6 +164,21 @@ Public MustInherit Class FormTest
     ''' <summary>Today's folder of saved photos, as the forms name it.</summary>
     Protected Function DayDir() As String
         Return Path.Combine(NewDir, Format(Now, "yyyy年MM月dd日"))
+    End Function
+
+    ''' <summary>
+    ''' Archived photos: two of one drug, under a ten- and a nine-character key, and one with no
+    ''' CSV line.
+    ''' </summary>
+    Protected Sub MakeArchive()
+        Photo(Path.Combine(OldDir, "1111111110(20250101-0900).jpg"), Color.Red)
+        Photo(Path.Combine(OldDir, "1111111119(20250102-0900).jpg"), Color.Blue)
+        Photo(Path.Combine(OldDir, "9999999990(20250103-0900).jpg"), Color.Lime)
+    End Sub
+
+    ''' <summary>The colour of the archived photo that a row of an archive grid names.</summary>
+    Protected Function ColourOf(ByVal grid As DataGridView, ByVal row As Integer) As Color
+        Return {Color.Red, Color.Blue, Color.Lime}.First(Function(c) IsColour(Path.Combine(OldDir, CStr(grid(1, row).Value)), c))
     End Function
 
     ''' <summary>The archived copies of a code in YAKIMG_OLD.</summary>
