@@ -41,7 +41,7 @@ Public Class Form4
                     Dim code As String = row.Cells(1).Value
                     ' The image as Form5 listed it, by its name in the folder: code.jpg, else
                     ' code.jpeg, the extension in any case.
-                    Dim file_fp As String = Directory.GetFiles(FolderName, code + ".*").Where(Function(f) Path.GetExtension(f).ToLower() = ".jpg" Or Path.GetExtension(f).ToLower() = ".jpeg").OrderBy(Function(f) f.Length).First()
+                    Dim file_fp As String = Directory.GetFiles(FolderName, code + ".*").Where(Function(f) {".jpg", ".jpeg"}.Contains(Path.GetExtension(f).ToLower())).OrderBy(Function(f) f.Length).First()
                     ' As in Form1's Button5, the photo being replaced is archived first as
                     ' code(yyyyMMdd-HHmm).jpg.
                     If System.IO.File.Exists(dir_gazo + code + ".jpg") Then
