@@ -799,6 +799,12 @@ aa:
 
                 Do While Not IsNothing(strLine)
                     sp = strLine.Split(",")
+                    ' Field 11 is read, so a line of fewer than 12 fields, such as a blank one,
+                    ' names no drug and is passed over.
+                    If sp.Length < 12 Then
+                        strLine = stReader.ReadLine()
+                        Continue Do
+                    End If
                     code = sp(2)
                     code = code.Replace("""", "")
                     kj = sp(11)

@@ -570,8 +570,12 @@ Public Class Form2
                     '読み込んだデータを,で分割し、配列stCsvに格納
                     stCsv = stBuffer.Split(CChar(","))
 
-                    ' Each CSV line needs at least 12 fields because index 11 is read. A shorter
-                    ' line throws and stops the list from being built.
+                    ' Index 11 is read, so a line of fewer than 12 fields, such as a blank one,
+                    ' names no drug and is passed over.
+                    If stCsv.Length < 12 Then
+                        stBuffer = sr.ReadLine()
+                        Continue Do
+                    End If
                     knpplus_temp = stCsv(2)
                     knpplus_temp = knpplus_temp.Replace("""", "")
                     knp_full_temp = stCsv(11)

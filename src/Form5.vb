@@ -100,9 +100,13 @@ Public Class Form5
                         csv_data = myReader.ReadLine 'CSVファイルを１行読み込む
 
                         While (IsNothing(csv_data) = False) 'データが無くなるまで繰り返す
-                            ' data(11) is read, so each CSV line needs at least twelve
-                            ' comma-separated fields.
+                            ' data(11) is read, so a line of fewer than twelve comma-separated
+                            ' fields, such as a blank one, names no drug and is passed over.
                             data = csv_data.Split(","c)
+                            If data.Length < 12 Then
+                                csv_data = myReader.ReadLine
+                                Continue While
+                            End If
                             data_bn = data(2)
                             data_bn = data_bn.Replace("""", "")
                             data_hn = data(11)
@@ -155,6 +159,10 @@ mynext:
 
                         While (IsNothing(csv_data) = False) 'データが無くなるまで繰り返す
                             data = csv_data.Split(","c)
+                            If data.Length < 12 Then
+                                csv_data = myReader.ReadLine
+                                Continue While
+                            End If
                             data_bn = data(2)
                             data_bn = data_bn.Replace("""", "")
                             data_hn = data(11)

@@ -168,12 +168,13 @@ Public MustInherit Class FormTest
 
     ''' <summary>
     ''' Archived photos: two of one drug, under a ten- and a nine-character key, and one with no
-    ''' CSV line.
+    ''' CSV line, whose look-up reads the whole drug master, which here ends in a blank line.
     ''' </summary>
     Protected Sub MakeArchive()
         Photo(Path.Combine(OldDir, "1111111110(20250101-0900).jpg"), Color.Red)
         Photo(Path.Combine(OldDir, "1111111119(20250102-0900).jpg"), Color.Blue)
         Photo(Path.Combine(OldDir, "9999999990(20250103-0900).jpg"), Color.Lime)
+        File.AppendAllText(Path.Combine(Root, "医薬品マスター.csv"), vbCrLf)
     End Sub
 
     ''' <summary>The colour of the archived photo that a row of an archive grid names.</summary>
