@@ -113,9 +113,9 @@ Public Class Form1
                 If TextBox1.Text <> "" Then
                     kensaku_moji = TextBox1.Text
                     Do While (kensaku_gyou < DataGridView3.RowCount)
-                        ' The text is matched against hidden column 3, the CSV field-6 name. VB
-                        ' Like treats ?, # and [ in the typed text as pattern characters.
-                        If DataGridView3(3, kensaku_gyou).Value Like "*" + TextBox1.Text + "*" Then
+                        ' The narrowed text is matched against hidden column 3, the CSV field-6
+                        ' name. VB Like treats ?, # and [ in the typed text as pattern characters.
+                        If DataGridView3(3, kensaku_gyou).Value Like "*" + s + "*" Then
                             DataGridView3.ClearSelection()
                             DataGridView3.Rows(kensaku_gyou).Selected = True
                             DataGridView3.FirstDisplayedScrollingRowIndex = kensaku_gyou

@@ -121,9 +121,9 @@ Public Class Form2
                 kensaku_moji = TextBox1.Text
 
                 Do While kensaku_gyou < DataGridView2.RowCount
-                    ' Matching uses VB Like on the hidden half-width name, so ?, # and [ typed in
-                    ' the box act as pattern characters, not literals.
-                    If DataGridView2.Item(3, kensaku_gyou).Value Like "*" + TextBox1.Text + "*" Then
+                    ' Matching uses VB Like of the narrowed text on the hidden half-width name, so
+                    ' ?, # and [ typed in the box act as pattern characters, not literals.
+                    If DataGridView2.Item(3, kensaku_gyou).Value Like "*" + text_name + "*" Then
                         DataGridView2.ClearSelection()
                         DataGridView2.Rows(kensaku_gyou).Selected = True
                         DataGridView2.FirstDisplayedScrollingRowIndex = kensaku_gyou

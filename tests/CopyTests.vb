@@ -186,7 +186,7 @@ Public Class CopyTests
         Photo(Path.Combine(OldDir, "1111111119(20250102-0900).jpg"), Color.Blue)
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
         f1.CheckBox2.Checked = True
-        f1.TextBox1.Text = "ｱﾑﾛ"
+        f1.TextBox1.Text = "アムロ"
         f1.Button1.PerformClick()
         Assert.Equal(0, f1.kensaku_gaitou)
         Assert.Equal("検索行：1行目", f1.Label3.Text)

@@ -83,7 +83,7 @@ Public Class DeleteTests
         Dim second As Integer = Math.Max(RowOf(grid, 0, "1111111110"), RowOf(grid, 0, "1111111119"))
         Dim found As String = CStr(grid(1, second).Value)
         Dim colour As Color = ColourOf(grid, second)
-        f2.TextBox1.Text = "ｱﾑﾛ"
+        f2.TextBox1.Text = "アムロ"
         f2.Button1.PerformClick()
         f2.Button1.PerformClick()
         Assert.Equal("検索行：" & second + 1 & "行目", f2.Label1.Text)
