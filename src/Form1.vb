@@ -200,8 +200,10 @@ Public Class Form1
             Else
                 If TextBox2.Text <> "" Then
                     Me.Cursor = Cursors.WaitCursor
-                    ' The grid is rebuilt by hand with the same three-column layout as the
-                    ' database result, so the index-based reads elsewhere keep working.
+                    ' The grid is unbound from an earlier database result and rebuilt by hand
+                    ' with the same three-column layout, so the index-based reads elsewhere keep
+                    ' working.
+                    DataGridView2.DataSource = Nothing
                     DataGridView2.Columns.Clear()
                     Dim dm2 As String = ""
                     dm2 = StrConv(TextBox2.Text, vbNarrow)

@@ -63,6 +63,11 @@ Public Class CopyTests
         ClickRow(f1.DataGridView2, RowOf(f1.DataGridView2, 0, "3333333330"))
         Assert.Null(f1.PictureBox2.Image)
         Assert.Equal("NO IMAGE", f1.Label6.Text)
+
+        ' The hidden drug master search fills the grid that the database search bound.
+        f1.CheckBox3.Checked = True
+        f1.Button2.PerformClick()
+        Assert.Equal({"222222222"}, Column(f1.DataGridView2, 0))
     End Sub
 
     <Fact>
