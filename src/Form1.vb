@@ -1007,8 +1007,9 @@ loop_0:
     End Sub
 
     Private Sub PictureBox1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles PictureBox1.DragEnter
-        ' Only file drops are accepted. For other data, Effect stays None and the drop is refused.
-        If e.Data.GetDataPresent(DataFormats.FileDrop) Then
+        ' Only file drops are accepted, and not in archive mode, where the import button is off
+        ' too and Button5 copies an archived photo. Else Effect stays None and the drop is refused.
+        If e.Data.GetDataPresent(DataFormats.FileDrop) And CheckBox2.Checked = False Then
             e.Effect = DragDropEffects.Copy
         End If
     End Sub

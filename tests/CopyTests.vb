@@ -146,12 +146,21 @@ Public Class CopyTests
         Photo(dropped, Color.Yellow)
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
         Dim data As New DataObject(DataFormats.FileDrop, New String() {dropped})
+        Dim enter As New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
+        Raise(f1.PictureBox1, "OnDragEnter", enter)
+        Assert.Equal(DragDropEffects.Copy, enter.Effect)
         Raise(f1.PictureBox1, "OnDragDrop", New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
         Assert.Equal("取込画像：" + dropped, f1.Label3.Text)
 
         PickTarget("ﾛｷｿ", "4444444440")
         f1.Button5.PerformClick()
         Assert.True(IsColour(Path.Combine(NowDir, "4444444440.jpg"), Color.Yellow))
+
+        ' In archive mode, where Button5 copies an archived photo, a drop is refused.
+        f1.CheckBox2.Checked = True
+        enter = New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
+        Raise(f1.PictureBox1, "OnDragEnter", enter)
+        Assert.Equal(DragDropEffects.None, enter.Effect)
     End Sub
 
     <Fact>
