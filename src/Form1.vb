@@ -277,8 +277,9 @@ Public Class Form1
         End If
         If er_ck = 0 Then
             If CheckBox2.Checked = False Then
-                ' Copying a drug's photo onto the same code does nothing and shows no message.
-                If kikin_code1 <> kikin_code2 Then
+                ' Copying a drug's photo onto the same code does nothing and shows no message. An
+                ' imported or dropped picture is copied whatever source drug was picked before it.
+                If kikin_code1 <> kikin_code2 Or sinki_fileName <> "" Then
                     Dim file_fp As String = ""
                     ' An imported or dropped picture in sinki_fileName takes precedence over the
                     ' source drug's photo.

@@ -127,6 +127,8 @@ Public Class CopyTests
         FileAnswer = Path.Combine(folder, "pic.jpg")
         Photo(FileAnswer, Color.Lime)
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
+        ' The drug picked as the source before the import is the target.
+        ClickRow(SearchSource("ﾛｷｿ").DataGridView1, 0)
         f1.Button4.PerformClick()
         Assert.Equal(My.Computer.FileSystem.SpecialDirectories.Desktop, FileDialogFolder)
         Assert.Equal("取込画像：" + FileAnswer, f1.Label3.Text)
