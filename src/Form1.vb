@@ -710,10 +710,13 @@ aa:
 
         If fln.ShowDialog() = Windows.Forms.DialogResult.OK Then
             fs = New FileStream(fln.FileName, FileMode.Open, FileAccess.Read)
-            PictureBox1.Image = Image.FromStream(fs)
-            fs.Close()
+            Try
+                PictureBox1.Image = Image.FromStream(fs)
+            Finally
+                fs.Close()
+            End Try
             ' Set only after the image has loaded. A file that is not an image throws before this
-            ' point and leaves sinki_fileName empty.
+            ' point, with its stream closed, and leaves sinki_fileName empty.
             sinki_fileName = fln.FileName
             Form6.yomikomi_dir = System.IO.Path.GetDirectoryName(fln.FileName)
             Label3.Visible = True
@@ -1028,9 +1031,14 @@ loop_0:
         ' Only the first of several dropped files is used.
         Dim drop_file As String = drop_data(0)
 
-        ' Unlike the other loads, Image.FromFile keeps the dropped file open while the image is
-        ' shown. A file that is not an image throws here.
-        PictureBox1.Image = Image.FromFile(drop_file)
+        ' As with the other loads, the file is read through a FileStream that is closed at once,
+        ' so the dropped file is not held open. A file that is not an image throws here.
+        Dim fs As New FileStream(drop_file, FileMode.Open, FileAccess.Read)
+        Try
+            PictureBox1.Image = Image.FromStream(fs)
+        Finally
+            fs.Close()
+        End Try
         Label3.Visible = True
         Label3.Text = "取込画像：" + drop_file
         sinki_fileName = drop_file

@@ -482,8 +482,11 @@ Public Class Form2
         If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
             Dim fs_ As New System.IO.FileStream(ofd.FileName, IO.FileMode.Open, IO.FileAccess.Read)
-            PictureBox1.Image = System.Drawing.Image.FromStream(fs_)
-            fs_.Close()
+            Try
+                PictureBox1.Image = System.Drawing.Image.FromStream(fs_)
+            Finally
+                fs_.Close()
+            End Try
 
             sinki_fileName = ofd.FileName
             Label1.Visible = True
