@@ -188,10 +188,9 @@ Public Class Form2
                 ' the file that row's photo was loaded from.
                 Filename = dir_gazo & kikin_code1 & ".jpg"
                 ' Either the current photo or an imported file being present allows deletion.
-                ' Style 1 is OK/Cancel, and 1 means OK.
                 If System.IO.File.Exists(Filename) = True Or System.IO.File.Exists(sinki_fileName) = True Then
-                    i = MsgBox("画像を削除してもよいですか", 1, "画像削除")
-                    If i = 1 Then
+                    i = MsgBox("画像を削除してもよいですか", MsgBoxStyle.OkCancel, "画像削除")
+                    If i = vbOK Then
                         '通常削除
 
                         If CheckBox2.Checked = False And CheckBox1.Checked = False Then
@@ -229,8 +228,8 @@ Public Class Form2
                 End If
             Else
                 '2008.09.16
-                Dim j As Integer = MsgBox("画像を削除してもよいですか", 1, "画像削除")
-                If j = 1 Then
+                Dim j As Integer = MsgBox("画像を削除してもよいですか", MsgBoxStyle.OkCancel, "画像削除")
+                If j = vbOK Then
                     ' In archive mode deletion is always permanent. The file of the selected row
                     ' is removed first, then its grid row.
                     System.IO.File.Delete(dir_img_old & DataGridView2.SelectedCells(1).Value)
