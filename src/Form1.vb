@@ -312,7 +312,7 @@ Public Class Form1
                                 bmp.Save(dir_gazo + kikin_code2 + ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
                                 bmp.Dispose()
                             Catch ex As Exception
-                                MsgBox("RPPMANを終了してから" & Chr(13) & Chr(10) & "再度、画像複写を行って下さい")
+                                MsgBox("RPPMANを終了してから" & vbCrLf & "再度、画像複写を行って下さい")
                                 GoTo aa
                             End Try
 
