@@ -435,7 +435,7 @@ Public Class Form2
     Public Shared Function MidB(ByVal stTarget As String, ByVal iStart As Int32, ByVal iByteSize As Int32) As String
         Dim enc As Encoding = Encoding.GetEncoding("Shift_JIS")
         Dim byteTarget() As Byte = enc.GetBytes(stTarget)
-        MidB = enc.GetString(byteTarget, CType(iStart - 1, Integer), iByteSize)
+        MidB = enc.GetString(byteTarget, iStart - 1, iByteSize)
     End Function
 
 
@@ -570,7 +570,7 @@ Public Class Form2
                     '末尾まで読み込んだ時は、stBufferの値が"Nothing"になる
 
                     '読み込んだデータを,で分割し、配列stCsvに格納
-                    stCsv = stBuffer.Split(CChar(","))
+                    stCsv = stBuffer.Split(","c)
 
                     ' Index 11 is read, so a line of fewer than 12 fields, such as a blank one,
                     ' names no drug and is passed over.

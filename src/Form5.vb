@@ -85,7 +85,7 @@ Public Class Form5
                     ' A .jpg with the same ten digits already in YAKIMG_NOW makes this a
                     ' replacement (DataGridView1). Otherwise it is new (DataGridView2). A .jpeg
                     ' source is also checked against the .jpg name.
-                    If CStr(Dir(file_name)) <> "" Then
+                    If Dir(file_name) <> "" Then
 
                         Dim csv_data As String 'CSVファイルから読み込んだデータを代入するための変数
                         Dim file_name_g As String = ""
