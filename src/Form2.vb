@@ -550,7 +550,7 @@ Public Class Form2
                 ' CSV key. For "123456789X(...).jpg" they are "123456789X" and "123456789".
                 Dim knpplus As String = Microsoft.VisualBasic.Left(System.IO.Path.GetFileName(f), 10)
                 Dim knp_full As String = Microsoft.VisualBasic.Left(System.IO.Path.GetFileName(f), 9)
-                Dim yakunape_ As String = ""
+                Dim yakname_ As String = ""
                 Dim yakname_half_ As String = ""
 
                 ' The CSV is reopened and scanned from the top for every archived file, so build
@@ -582,8 +582,8 @@ Public Class Form2
                     knpplus_temp = knpplus_temp.Replace("""", "")
                     knp_full_temp = stCsv(11)
                     knp_full_temp = knp_full_temp.Replace("""", "")
-                    yakunape_ = stCsv(4)
-                    yakunape_ = yakunape_.Replace("""", "")
+                    yakname_ = stCsv(4)
+                    yakname_ = yakname_.Replace("""", "")
                     yakname_half_ = stCsv(6)
                     yakname_half_ = yakname_half_.Replace("""", "")
 
@@ -592,7 +592,7 @@ Public Class Form2
                     ' match from the end of the file.
                     If knp_full = knpplus_temp Then
                         DataGridView2.Rows.Add()
-                        DataGridView2.Item(2, row_cnt).Value = yakunape_
+                        DataGridView2.Item(2, row_cnt).Value = yakname_
                         DataGridView2.Item(0, row_cnt).Value = knpplus
                         DataGridView2.Item(1, row_cnt).Value = System.IO.Path.GetFileName(f)
                         DataGridView2.Item(3, row_cnt).Value = yakname_half_
