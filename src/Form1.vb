@@ -60,31 +60,31 @@ Public Class Form1
                 If CheckBox1.Checked = False Then
                     Dim ocon As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + dir_mdb)
                     Dim oCmd As OleDbCommand = ocon.CreateCommand()
-                    Dim dt As New OleDbDataAdapter(oCmd)
+                    Dim da As New OleDbDataAdapter(oCmd)
                     Dim dtab As New DataTable
                     ' OleDb parameters bind by position, not by name, so they must be added in the
                     ' order of the ? marks. The % wildcards make each one a contains match.
                     oCmd.CommandText = "SELECT knpplus,manyvol,yakname From YAKSUB20 WHERE yakname LIKE ? OR yakname LIKE ? ORDER BY yakname"
                     oCmd.Parameters.AddWithValue("@p1", "%" + dm_hir + "%")
                     oCmd.Parameters.AddWithValue("@p2", "%" + dm_kana + "%")
-                    dt.Fill(dtab)
+                    da.Fill(dtab)
                     Me.DataGridView1.DataSource = dtab
                     dtab.Dispose()
-                    dt.Dispose()
+                    da.Dispose()
                     oCmd.Dispose()
                     ocon.Dispose()
                 Else
                     Dim ocon As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + dir_mdb)
                     Dim oCmd As OleDbCommand = ocon.CreateCommand()
-                    Dim dt As New OleDbDataAdapter(oCmd)
+                    Dim da As New OleDbDataAdapter(oCmd)
                     Dim dtab As New DataTable
                     oCmd.CommandText = "SELECT knpplus,manyvol,yakname From YAKSUB WHERE yakname LIKE ? OR yakname LIKE ? ORDER BY yakname"
                     oCmd.Parameters.AddWithValue("@p1", "%" + dm_hir + "%")
                     oCmd.Parameters.AddWithValue("@p2", "%" + dm_kana + "%")
-                    dt.Fill(dtab)
+                    da.Fill(dtab)
                     Me.DataGridView1.DataSource = dtab
                     dtab.Dispose()
-                    dt.Dispose()
+                    da.Dispose()
                     oCmd.Dispose()
                     ocon.Dispose()
                 End If
@@ -178,15 +178,15 @@ Public Class Form1
 
                 Dim ocon As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + dir_mdb)
                 Dim oCmd As OleDbCommand = ocon.CreateCommand()
-                Dim dt As New OleDbDataAdapter(oCmd)
+                Dim da As New OleDbDataAdapter(oCmd)
                 Dim dtab As New DataTable
                 oCmd.CommandText = "SELECT knpplus,manyvol,yakname From YAKSUB20 WHERE yakname LIKE ? OR yakname LIKE ? ORDER BY yakname"
                 oCmd.Parameters.AddWithValue("@p1", "%" + dm_hir + "%")
                 oCmd.Parameters.AddWithValue("@p2", "%" + dm_kana + "%")
-                dt.Fill(dtab)
+                da.Fill(dtab)
                 Me.DataGridView2.DataSource = dtab
                 dtab.Dispose()
-                dt.Dispose()
+                da.Dispose()
                 oCmd.Dispose()
                 ocon.Dispose()
                 Me.DataGridView2.Columns(1).Visible = False
