@@ -775,7 +775,7 @@ aa:
             DataGridView3.Columns(3).Visible = False
             Dim rowIndex As Integer = 0
             Dim rowIndex2 As Integer = 0
-            Dim folderPath As String
+            Dim filePath As String
             Dim fp As String
             Dim yp As String
             Dim sp() As String
@@ -786,13 +786,13 @@ aa:
             Dim files() As String = System.IO.Directory.GetFiles _
             (dir_img_old)
 
-            For Each folderPath In files
+            For Each filePath In files
                 ' Archive names are read by position. fp takes the first 10 characters and yp the
                 ' first 9, which must equal the CSV code in field 2. A backup made for a
                 ' 9-character code, e.g. 123456789(yyyyMMdd-HHmm).jpg, gives yp 123456789 and fp
                 ' 123456789(.
-                fp = Microsoft.VisualBasic.Left(System.IO.Path.GetFileName(folderPath), 10)
-                yp = Microsoft.VisualBasic.Left(System.IO.Path.GetFileName(folderPath), 9)
+                fp = Microsoft.VisualBasic.Left(System.IO.Path.GetFileName(filePath), 10)
+                yp = Microsoft.VisualBasic.Left(System.IO.Path.GetFileName(filePath), 9)
                 yaku_k = ""
                 yaku_h = ""
 
@@ -825,7 +825,7 @@ aa:
                         DataGridView3(0, rowIndex).Value = fp
 
 
-                        DataGridView3(1, rowIndex).Value = System.IO.Path.GetFileName(folderPath)
+                        DataGridView3(1, rowIndex).Value = System.IO.Path.GetFileName(filePath)
                         DataGridView3(3, rowIndex).Value = yaku_h
                         rowIndex += 1
                         ' Skips the NO NAME row. The reader is closed at loop_0 on both paths.
@@ -843,7 +843,7 @@ aa:
                 DataGridView3(0, rowIndex).Value = fp
 
 
-                DataGridView3(1, rowIndex).Value = System.IO.Path.GetFileName(folderPath)
+                DataGridView3(1, rowIndex).Value = System.IO.Path.GetFileName(filePath)
                 DataGridView3(3, rowIndex).Value = "NO NAME"
 
                 rowIndex += 1
