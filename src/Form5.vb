@@ -174,7 +174,7 @@ mynext:
                                 Form4.DataGridView2.Item(0, data_N_count).Value = file_name_g
                                 Form4.DataGridView2.Item(1, data_N_count).Value = ck_file_name
                                 data_N_count = data_N_count + 1
-                                GoTo myod2
+                                GoTo mynext2
                             End If
                             csv_data = myReader.ReadLine 'ファイルを次の行に進める
                         End While
@@ -184,7 +184,7 @@ mynext:
                         Form4.DataGridView2.Item(1, data_N_count).Value = ck_file_name
                         data_N_count = data_N_count + 1
 
-myod2:
+mynext2:
                         myReader.Close() 'ファイルを閉じる
 
                         Label1.Visible = True
