@@ -1,4 +1,4 @@
-''' <summary>Form1: copying a drug's photo to another drug (jobs C1 to C9).</summary>
+''' <summary>Form1: copying a drug's photo to another drug.</summary>
 Public Class CopyTests
     Inherits FormTest
 
@@ -17,7 +17,7 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C1_SourceSearchNarrowsTheTextAndMatchesBothDashes()
+    Public Sub SourceSearchNarrowsTheTextAndMatchesBothDashes()
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
         f1.Button3.Select()
         SearchSource("")
@@ -31,7 +31,7 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C2_OldMasterSearchesYakSub()
+    Public Sub OldMasterSearchesYakSub()
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
         Assert.Equal(0, SearchSource("ｷｭｳ").DataGridView1.RowCount)
         f1.CheckBox1.Checked = True
@@ -39,7 +39,7 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C3_PickedSourceShowsItsPhotoOrNoImage()
+    Public Sub PickedSourceShowsItsPhotoOrNoImage()
         Photo(Path.Combine(NowDir, "1111111110.jpg"), Color.Red)
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
         ClickRow(SearchSource("ｱﾑﾛ").DataGridView1, 0)
@@ -53,7 +53,7 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C4_PickedTargetShowsItsPhotoOrNoImage()
+    Public Sub PickedTargetShowsItsPhotoOrNoImage()
         Photo(Path.Combine(NowDir, "2222222220.jpg"), Color.Blue)
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
         PickTarget("ｺｰ", "2222222220")
@@ -71,7 +71,7 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C5_CopySavesANewTargetAndItsDayCopy()
+    Public Sub CopySavesANewTargetAndItsDayCopy()
         Photo(Path.Combine(NowDir, "1111111110.jpg"), Color.Red)
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
         ClickRow(SearchSource("ｱﾑﾛ").DataGridView1, 0)
@@ -85,7 +85,7 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C5_OverwriteAsksThenArchivesTheOldPhotoBeforeReplacingIt()
+    Public Sub OverwriteAsksThenArchivesTheOldPhotoBeforeReplacingIt()
         Photo(Path.Combine(NowDir, "1111111110.jpg"), Color.Red)
         Photo(Path.Combine(NowDir, "2222222220.jpg"), Color.Blue)
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
@@ -106,7 +106,7 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C5_CopyNeedsASourcePhotoAndATarget()
+    Public Sub CopyNeedsASourcePhotoAndATarget()
         Photo(Path.Combine(NowDir, "1111111110.jpg"), Color.Red)
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
         f1.Button5.PerformClick()
@@ -122,7 +122,7 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C6_ImportedPictureIsTheSourceAndTheNextDialogOpensInItsFolder()
+    Public Sub ImportedPictureIsTheSourceAndTheNextDialogOpensInItsFolder()
         Dim folder As String = Directory.CreateDirectory(Path.Combine(Root, "camera")).FullName
         FileAnswer = Path.Combine(folder, "pic.jpg")
         Photo(FileAnswer, Color.Lime)
@@ -143,7 +143,7 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C7_DroppedFileIsTheSource()
+    Public Sub DroppedFileIsTheSource()
         Dim dropped As String = Path.Combine(Root, "dropped.jpg")
         Photo(dropped, Color.Yellow)
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
@@ -166,7 +166,7 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C8_ArchiveModeListsNamesAndCopiesThePickedPhotoOrTheLastHit()
+    Public Sub ArchiveModeListsNamesAndCopiesThePickedPhotoOrTheLastHit()
         MakeArchive()
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
         f1.CheckBox2.Checked = True
@@ -197,7 +197,7 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C8_FindNextRestartsOnNewTextAndWrapsAtTheLastRow()
+    Public Sub FindNextRestartsOnNewTextAndWrapsAtTheLastRow()
         Photo(Path.Combine(OldDir, "1111111110(20250101-0900).jpg"), Color.Red)
         Photo(Path.Combine(OldDir, "1111111119(20250102-0900).jpg"), Color.Blue)
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
@@ -219,7 +219,7 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C8_DownKeyAfterAHitShowsAndCopiesTheNextRow()
+    Public Sub DownKeyAfterAHitShowsAndCopiesTheNextRow()
         MakeArchive()
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
         PickTarget("ﾛｷｿ", "4444444440")
@@ -235,7 +235,7 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub C9_ClearResetsBothPanesAndBackClosesToTheMenu()
+    Public Sub ClearResetsBothPanesAndBackClosesToTheMenu()
         Photo(Path.Combine(NowDir, "1111111110.jpg"), Color.Red)
         Dim f1 As WindowsApplication1.Form1 = OpenCopy()
         ClickRow(SearchSource("ｱﾑﾛ").DataGridView1, 0)

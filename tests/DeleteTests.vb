@@ -1,4 +1,4 @@
-''' <summary>Form2: deleting a drug's photo (jobs D1 to D4).</summary>
+''' <summary>Form2: deleting a drug's photo.</summary>
 Public Class DeleteTests
     Inherits FormTest
 
@@ -10,7 +10,7 @@ Public Class DeleteTests
     End Function
 
     <Fact>
-    Public Sub D1_PickedDrugShowsItsPhotoOrNoImage()
+    Public Sub PickedDrugShowsItsPhotoOrNoImage()
         Photo(Path.Combine(NowDir, "4444444440.jpg"), Color.Red)
         Dim f2 As WindowsApplication1.Form2 = OpenDelete()
         ClickRow(Search("ロキソ").DataGridView1, 0)
@@ -24,7 +24,7 @@ Public Class DeleteTests
     End Sub
 
     <Fact>
-    Public Sub D1_DoubleClickShowsTheNameCutTo24BytesWithoutMiddleDots()
+    Public Sub DoubleClickShowsTheNameCutTo24BytesWithoutMiddleDots()
         Photo(Path.Combine(NowDir, "6666666660.jpg"), Color.Red)
         Dim f2 As WindowsApplication1.Form2 = OpenDelete()
         ClickRow(Search("ｱｾﾄ").DataGridView1, 0)
@@ -33,7 +33,7 @@ Public Class DeleteTests
     End Sub
 
     <Fact>
-    Public Sub D2_DeleteArchivesThePhotoUnlessCompleteDeletion()
+    Public Sub DeleteArchivesThePhotoUnlessCompleteDeletion()
         Photo(Path.Combine(NowDir, "4444444440.jpg"), Color.Red)
         Photo(Path.Combine(NowDir, "1111111110.jpg"), Color.Blue)
         Dim f2 As WindowsApplication1.Form2 = OpenDelete()
@@ -52,7 +52,7 @@ Public Class DeleteTests
     End Sub
 
     <Fact>
-    Public Sub D2_DeleteNeedsAPhotoAndAsksFirst()
+    Public Sub DeleteNeedsAPhotoAndAsksFirst()
         Photo(Path.Combine(NowDir, "4444444440.jpg"), Color.Red)
         Dim f2 As WindowsApplication1.Form2 = OpenDelete()
         f2.Button5.PerformClick()
@@ -70,7 +70,7 @@ Public Class DeleteTests
     End Sub
 
     <Fact>
-    Public Sub D3_ArchiveModeDeletesTheFoundOrPickedFile()
+    Public Sub ArchiveModeDeletesTheFoundOrPickedFile()
         MakeArchive()
         Dim f2 As WindowsApplication1.Form2 = OpenDelete()
         f2.CheckBox3.Checked = True
@@ -104,7 +104,7 @@ Public Class DeleteTests
     End Sub
 
     <Fact>
-    Public Sub D4_ClearResetsAndBackClosesToTheMenu()
+    Public Sub ClearResetsAndBackClosesToTheMenu()
         Photo(Path.Combine(NowDir, "4444444440.jpg"), Color.Red)
         Dim f2 As WindowsApplication1.Form2 = OpenDelete()
         ClickRow(Search("ﾛｷｿ").DataGridView1, 0)

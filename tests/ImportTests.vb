@@ -1,4 +1,4 @@
-''' <summary>The import: Form5 checks a folder and fills Form4, which imports it (jobs I1 to I3).</summary>
+''' <summary>The import: Form5 checks a folder and fills Form4, which imports it.</summary>
 Public Class ImportTests
     Inherits FormTest
 
@@ -27,7 +27,7 @@ Public Class ImportTests
     End Function
 
     <Fact>
-    Public Sub I1_FolderCheckListsReplacementsAndNewImagesByName()
+    Public Sub FolderCheckListsReplacementsAndNewImagesByName()
         Dim f4 As WindowsApplication1.Form4 = CheckFolder()
         Assert.True(f4.Visible)
         Assert.Equal(1, f4.ck_shoki)
@@ -39,7 +39,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub I2_ClosingTheCheckUnfinishedClosesTheImport()
+    Public Sub ClosingTheCheckUnfinishedClosesTheImport()
         Menu.Show()
         Menu.Button3.PerformClick()
         Dim f4 As WindowsApplication1.Form4 = MyProject.Forms.Form4
@@ -49,7 +49,7 @@ Public Class ImportTests
     End Sub
 
     <Fact>
-    Public Sub I3_ImportArchivesReplacedPhotosAndSavesEachImage()
+    Public Sub ImportArchivesReplacedPhotosAndSavesEachImage()
         Dim f4 As WindowsApplication1.Form4 = CheckFolder()
         Answers.Enqueue(DialogResult.Cancel)
         f4.Button1.PerformClick()

@@ -1,4 +1,4 @@
-''' <summary>The start and the menu (job M1).</summary>
+''' <summary>The start and the menu.</summary>
 Public Class MenuTests
     Inherits FormTest
 
@@ -13,7 +13,7 @@ Public Class MenuTests
     End Class
 
     <Fact>
-    Public Sub M1_ProgramStartsOnTheMenuWhichOpensEachWindowAndWaitsForIt()
+    Public Sub ProgramStartsOnTheMenuWhichOpensEachWindowAndWaitsForIt()
         Assert.Same(Menu(), New Start().CreateMainForm())
         Menu.Show()
         Dim windows As New List(Of Form)
