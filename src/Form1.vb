@@ -774,7 +774,6 @@ aa:
             DataGridView3.Columns(1).Visible = False
             DataGridView3.Columns(3).Visible = False
             Dim rowIndex As Integer = 0
-            Dim rowIndex2 As Integer = 0
             Dim filePath As String
             Dim fp As String
             Dim yp As String

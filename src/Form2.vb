@@ -539,7 +539,6 @@ Public Class Form2
             DataGridView2.Columns(3).Visible = False
 
             Dim row_cnt As Integer = 0
-            Dim img_cnt As Integer = 0
 
             ' Every file in the archive folder becomes one row, whatever its extension. row_cnt is
             ' the index of the next row to fill.
